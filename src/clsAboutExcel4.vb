@@ -161,6 +161,8 @@ ExitProc:   'リソース解放
                 Exit Function
             End If
 
+        Catch ex As NotImplementedException
+            ' A runtime without a COM registry cannot look the ProgID up; CreateObject below decides.
         Catch ex As Exception
             g_strFatalErrMSG = "Excel.Applicationの探索に失敗しました。" & vbNewLine & ex.Message
             If blnDispFatalError = True Then
@@ -192,7 +194,7 @@ ExitProc:   'リソース解放
         End If
         If blnNewOpen Then
             Try
-                objExcel = Activator.CreateInstance(objType) 'CreateObjectと等価
+                objExcel = CreateObject(g_cnsExcelApplication)
                 GetExcelInstance = True
             Catch ex As Exception
                 g_strFatalErrMSG = "Excel.Applicationの起動に失敗しました。" & vbNewLine & ex.Message

@@ -291,4 +291,13 @@ Public Class clsMessageBox2REx
             Return MessageBox.Show(strMessage, strTitle, intButtons, intIcon, intDefault)
         End Try
     End Function
+
+    ''' <summary>
+    ''' True when the owner can carry a dialog centred on it: it exists, is not disposed, is visible
+    ''' and is not minimised.
+    ''' </summary>
+    Private Function FP_CanUseOwnerForm(ByVal objOwner As Form) As Boolean
+        Return objOwner IsNot Nothing AndAlso Not objOwner.IsDisposed AndAlso
+               objOwner.Visible AndAlso objOwner.WindowState <> FormWindowState.Minimized
+    End Function
 End Class

@@ -1393,7 +1393,7 @@ Friend Class dlgDataEntryForm
             Next
             ' The WSH object is released as soon as the list has been copied, before the matching
             ' loop runs.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(NetWork)
+            If System.Runtime.InteropServices.Marshal.IsComObject(NetWork) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(NetWork)
 
             ' No network drives are mapped, so no drive letter can be translated.
             If intNetwork < 0 Then

@@ -247,15 +247,16 @@ Public Class frmMakeExcelTool1
                 strMesg = strMesg & "(エクスポートされたデータがない場合は復旧できなくなります)" & vbNewLine
                 strMesg = strMesg & vbNewLine
                 strMesg = strMesg & "よろしいですね。"
-                ' Closing the form runs GP_SaveMakeExcelData. The blank value set here is kept
-                ' only if g_swNeedUpdate is False then; otherwise that method rebuilds
-                ' MakeExcelData from the table still in memory.
+                ' Closing the form runs GP_SaveMakeExcelData, which would rebuild MakeExcelData
+                ' from the table still in memory while g_swNeedUpdate is True. It is cleared here
+                ' with the blank value, so the blank is what stays.
                 If MessageBox2.DialogShow(Me, strMesg, Me.prpFormProgTitle, MessageBoxButtons.YesNo, _
                                         MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                     '
                     '   登録内容をブランクに
                     '
                     My.Settings.MakeExcelData = String.Empty
+                    g_swNeedUpdate = False
                     '
                     '   終了
                     '
@@ -909,7 +910,7 @@ Public Class frmMakeExcelTool1
             System.Threading.Thread.Sleep(500)
             System.Windows.Forms.Application.DoEvents()
             ' Releases the COM object behind the shortcut without waiting for garbage collection.
-            Marshal.ReleaseComObject(shortcut)
+            If Marshal.IsComObject(shortcut) Then Marshal.ReleaseComObject(shortcut)
             '
         Catch Exp As System.Exception
             strMessage = "デスクトップのショートカットの作成に失敗しました。" & vbNewLine & vbNewLine

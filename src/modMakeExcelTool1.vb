@@ -419,4 +419,17 @@ Module modMakeExcelTool1
         Public ReferenceStyle As Integer
     End Structure
     Friend g_tblMakeExcelData() As g_typMakeExcelData = Nothing
+
+    '■登録内容入力画面の更新モード(dlgDataEntryForm.prpUpdateMode)
+    Friend Enum eUPDATE_MODE
+        Henkou = 2      '登録のみ(既存修正)
+        Delete = 9      '削除
+    End Enum
+
+    '■変換後参照形式(g_typMakeExcelData.ReferenceStyle)
+    Friend Enum Ekind_ReferenceStyle
+        RefN = 0        '変更しない
+        RefA1 = 1       'A1参照形式
+        RefR1C1 = 2     'R1C1参照形式
+    End Enum
 End Module
