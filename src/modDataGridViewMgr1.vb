@@ -96,7 +96,8 @@ Module modDataGridViewMgr1
         If tblDisplayIndex Is Nothing Then Exit Sub
         If Not tblDisplayIndex.OrderBy(Function(intIndex) intIndex).SequenceEqual(Enumerable.Range(0, tblDisplayIndex.Length)) Then Exit Sub
         ' 表示位置の小さい順に置くと、後の列が先の列を動かさない
-        For intDisplayIndex As Integer = 0 To tblDisplayIndex.GetUpperBound(0)
+        For intIx As Integer = 0 To tblDisplayIndex.GetUpperBound(0)
+            Dim intDisplayIndex As Integer = intIx
             Dim objColumn As DataGridViewColumn = objDGV.Columns(Array.IndexOf(tblDisplayIndex, intDisplayIndex))
             objColumn.DisplayIndex = intDisplayIndex
             If objColumn.DisplayIndex <> intDisplayIndex Then

@@ -48,7 +48,7 @@ Public Class ListTests : Inherits ProgramTest
             .DataList_FormLocation = New Point(50, 60)
             .DataList_FormSize = New Size(700, 400)
         End With
-        Dim aryRestored(), aryReset() As Integer
+        Dim aryRestored() As Integer = Nothing, aryReset() As Integer = Nothing
         Dim objBounds As Rectangle
         Dim objScript As New UiScript()
         objScript.When(Of dlgDataListForm)(Sub(objList)
