@@ -5,11 +5,6 @@ Imports Microsoft.VisualBasic.ApplicationServices
 ''' <summary>Jobs of the main window: start, menus, later launch and the save at close.</summary>
 Public Class MainFormTests : Inherits ProgramTest
 
-    ''' <summary>One saved record in the layout FP_GetExportRec writes.</summary>
-    Private Shared Function Record(ParamArray aryField() As String) As String
-        Return String.Join(vbTab, aryField) & vbTab
-    End Function
-
     Private Shared ReadOnly RecordA As String = Record("Book1.xlsx", "0", "Book1.xltx", "", "", SavedTime.ToString(), "", "", "0")
     Private Shared ReadOnly RecordB As String = Record("Book2.xlsm", "1", "Book2.xlam", "pw", "Init.xlsm", SavedTime.ToString(), "", "TRUE", "2")
 

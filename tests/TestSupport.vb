@@ -56,10 +56,15 @@ Public MustInherit Class ProgramTest
     ''' <summary>Puts entries into the saved settings, one record a line as the program saves them.</summary>
     Friend Shared Sub SaveEntries(ByVal ParamArray aryEntry() As g_typMakeExcelData)
         ProgramMy.MySettings.Default.MakeExcelData = String.Join(vbNewLine, aryEntry.Select(
-            Function(typData) String.Join(vbTab, {typData.SrcFilename, typData.DstType.ToString(), typData.DstFilename, typData.DstPassword,
-                                                   typData.InitFilename, typData.UpdateTime.ToString(), typData.DstPassword2,
-                                                   If(typData.DstReadOnly, "TRUE", ""), typData.ReferenceStyle.ToString(), ""})))
+            Function(typData) Record(typData.SrcFilename, typData.DstType.ToString(), typData.DstFilename, typData.DstPassword,
+                                     typData.InitFilename, typData.UpdateTime.ToString(), typData.DstPassword2,
+                                     If(typData.DstReadOnly, "TRUE", ""), typData.ReferenceStyle.ToString())))
     End Sub
+
+    ''' <summary>One saved record in the layout FP_GetExportRec writes.</summary>
+    Protected Shared Function Record(ParamArray aryField() As String) As String
+        Return String.Join(vbTab, aryField) & vbTab
+    End Function
 
     ''' <summary>What the Excel stand-in printed while objAction ran.</summary>
     Protected Shared Function ExcelOutput(ByVal objAction As Action) As String()
