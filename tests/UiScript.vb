@@ -4,17 +4,21 @@ Imports System.Threading
 ''' Drives the program's modal forms from a test. Steps are queued with [When] and Answer; Run then
 ''' calls the code under test while a timer acts on each expected form once it is the top visible
 ''' form. A form that waits for no step is closed after a while (a dialog after 8 s, the main window
-''' after 20 s) and reported, so no test waits for ever; exceptions in the program's event handlers
-''' are reported too.
+''' after 20 s) and reported; from the fourth such form on it is disposed, as a close may be called
+''' off, so no test waits for ever. Exceptions in the program's event handlers are reported too.
 ''' </summary>
 Friend Class UiScript
     Private ReadOnly g_queSteps As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly g_lstFailures As New List(Of String)
     Private ReadOnly g_setBusy As New HashSet(Of Form)
+    Private ReadOnly g_setActed As New HashSet(Of Form)
     Private g_objLastActed As Form = Nothing
     Private g_dtmLastDone As DateTime
     Private g_dtmWaitStart As DateTime
     Private g_blnIdle As Boolean = False
+    Private g_intStalls As Integer = 0
+    Private g_objTopSeen As Form = Nothing
+    Private g_dtmTopSince As DateTime
 
     ''' <summary>The texts of the message boxes the script answered, in order.</summary>
     Friend ReadOnly Messages As New List(Of String)
@@ -62,14 +66,21 @@ Friend Class UiScript
     ' A step is taken once the application has gone idle, as a user's click comes after the idle
     ' that lets the program's double-click guard go. A form is ready unless a step is still running
     ' on it or it is a modal form already closing; the form acted on last is taken again only after
-    ' it has stayed on top for a while.
+    ' it has stayed on top for a while. The first step on a form waits for it to hold the focus (2 s
+    ' at most): the focus reaches it later than the idle, and entering the first radio button checks it.
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As EventArgs)
         Dim objTop As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(objForm) objForm.Visible)
+        If objTop IsNot g_objTopSeen Then
+            g_objTopSeen = objTop
+            g_dtmTopSince = Now
+        End If
         If Not g_blnIdle OrElse objTop Is Nothing OrElse g_setBusy.Contains(objTop) OrElse (objTop.Modal AndAlso objTop.DialogResult <> DialogResult.None) Then Exit Sub
         If objTop Is g_objLastActed AndAlso Now < g_dtmLastDone.AddMilliseconds(300) Then Exit Sub
         If g_queSteps.Count <> 0 AndAlso g_queSteps.Peek().Key.IsInstanceOfType(objTop) Then
+            If Not objTop.ContainsFocus AndAlso Not g_setActed.Contains(objTop) AndAlso Now < g_dtmTopSince.AddSeconds(2) Then Exit Sub
             Dim objStep As KeyValuePair(Of Type, Action(Of Form)) = g_queSteps.Dequeue()
             g_objLastActed = objTop
+            g_setActed.Add(objTop)
             g_blnIdle = False
             g_setBusy.Add(objTop)
             If TypeOf objTop Is dlgMessageBox2R Then Messages.Add(CType(objTop, dlgMessageBox2R).LBL_MESSAGE.Text)
@@ -89,7 +100,9 @@ Friend Class UiScript
             Dim strText As String = If(TypeOf objTop Is dlgMessageBox2R, CType(objTop, dlgMessageBox2R).LBL_MESSAGE.Text, objTop.Text)
             g_lstFailures.Add("no step for " & objTop.GetType().Name & ": " & strText)
             g_dtmWaitStart = Now
-            objTop.Close()
+            g_intStalls += 1
+            ' Closed after the tick, as a timer does not tick again while its own handler waits.
+            objTop.BeginInvoke(If(g_intStalls > 3, New MethodInvoker(AddressOf objTop.Dispose), New MethodInvoker(AddressOf objTop.Close)))
         End If
     End Sub
 End Class
