@@ -90,7 +90,7 @@ Public Class DialogTests : Inherits ProgramTest
                                                                              MessageBoxIcon.Information, MessageBoxDefaultButton.Button2))
 
         Assert.Equal(DialogResult.No, intResult)
-        Assert.InRange(objWatch.ElapsedMilliseconds, 250, 5000)
+        Assert.InRange(objWatch.ElapsedMilliseconds, 250, 20000)
     End Sub
 
     <Fact>

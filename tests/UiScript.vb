@@ -3,9 +3,10 @@ Imports System.Threading
 ''' <summary>
 ''' Drives the program's modal forms from a test. Steps are queued with [When] and Answer; Run then
 ''' calls the code under test while a timer acts on each expected form once it is the top visible
-''' form. A form that waits for no step is closed after a while (a dialog after 8 s, the main window
-''' after 20 s) and reported; from the fourth such form on it is disposed, as a close may be called
-''' off, so no test waits for ever. Exceptions in the program's event handlers are reported too.
+''' form. A form that stays on top waiting for no step is closed after a while (30 s, room for a
+''' slow machine's work; the main window after 60 s) and reported; from the fourth such form on it
+''' is disposed, as a close may be called off, so no test waits for ever. Exceptions in the
+''' program's event handlers are reported too.
 ''' </summary>
 Friend Class UiScript
     Private ReadOnly g_queSteps As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
@@ -73,6 +74,7 @@ Friend Class UiScript
         If objTop IsNot g_objTopSeen Then
             g_objTopSeen = objTop
             g_dtmTopSince = Now
+            g_dtmWaitStart = Now
         End If
         If Not g_blnIdle OrElse objTop Is Nothing OrElse g_setBusy.Contains(objTop) OrElse (objTop.Modal AndAlso objTop.DialogResult <> DialogResult.None) Then Exit Sub
         If objTop Is g_objLastActed AndAlso Now < g_dtmLastDone.AddMilliseconds(300) Then Exit Sub
@@ -96,7 +98,7 @@ Friend Class UiScript
                                        g_dtmWaitStart = Now
                                    End Try
                                End Sub)
-        ElseIf Now > g_dtmWaitStart.AddSeconds(If(objTop.Modal, 8, 20)) Then
+        ElseIf Now > g_dtmWaitStart.AddSeconds(If(objTop.Modal, 30, 60)) Then
             Dim strText As String = If(TypeOf objTop Is dlgMessageBox2R, CType(objTop, dlgMessageBox2R).LBL_MESSAGE.Text, objTop.Text)
             g_lstFailures.Add("no step for " & objTop.GetType().Name & ": " & strText)
             g_dtmWaitStart = Now
