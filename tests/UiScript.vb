@@ -76,6 +76,10 @@ Friend Class UiScript
             g_dtmTopSince = Now
             g_dtmWaitStart = Now
         End If
+        ' Mono raises no Idle while DoEvents runs, nor in a dialog that a timer opened from inside it,
+        ' as Windows does; the program's double-click guards wait for it. So, with a form on top for a
+        ' second and no step ended in that second, the Idle is raised here.
+        If Not g_blnIdle AndAlso Now > g_dtmTopSince.AddSeconds(1) AndAlso Now > g_dtmLastDone.AddSeconds(1) Then Application.RaiseIdle(EventArgs.Empty)
         If Not g_blnIdle OrElse objTop Is Nothing OrElse g_setBusy.Contains(objTop) OrElse (objTop.Modal AndAlso objTop.DialogResult <> DialogResult.None) Then Exit Sub
         If objTop Is g_objLastActed AndAlso Now < g_dtmLastDone.AddMilliseconds(300) Then Exit Sub
         If g_queSteps.Count <> 0 AndAlso g_queSteps.Peek().Key.IsInstanceOfType(objTop) Then

@@ -13,10 +13,10 @@ runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 testhome=$(mktemp -d)
 mkdir -p "$testhome/Desktop"
 log=$(mktemp)
-# The run is bounded (a normal one takes a few minutes); each test's start and end go to the log only,
-# so a run that is stopped names the test it stopped in.
+# The run is bounded (a normal one takes a few minutes, a slow machine more); each test's start and
+# end go to the log only, so a run that is stopped names the test it stopped in.
 HOME="$testhome" xvfb-run -a -s "-screen 0 1280x1024x24" \
-    timeout 1800 mono "$runner" "$PWD/tests/bin/Release/net48/MakeExcelTool1.Tests.dll" -noshadow -parallel none -verbose 2>&1 \
+    timeout 3600 mono "$runner" "$PWD/tests/bin/Release/net48/MakeExcelTool1.Tests.dll" -noshadow -parallel none -verbose 2>&1 \
     | tee "$log" | grep -v -E '\[(STARTING|FINISHED)\]'
 totals=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$log" | tail -n 1)
 read -r total errors failed skipped <<<"$(echo "$totals" | tr -cd '0-9 ' | tr -s ' ')"
