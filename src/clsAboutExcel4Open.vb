@@ -39,12 +39,7 @@ Partial Friend Class clsAboutExcel4
         End Try
 
         If blnDispFatalError = True Then
-            MessageBox2.DialogShow(g_objOwnerForm,
-                                   g_strFatalErrMSG,
-                                   "Excelテンプレート・アドイン作成",
-                                   MessageBoxButtons.OK,
-                                   MessageBoxIcon.Error,
-                                   MessageBoxDefaultButton.Button1)
+            ShowFatalMessage(g_cnsProgTitle, String.Empty, g_strFatalErrMSG)
         End If
         If blnNewInstance Then
             QuitExcelProc(objExcel)
