@@ -48,10 +48,14 @@ Public Class ColoredGroupBox1 : Inherits GroupBox
         ' The caption fill at x=6 hides the border line behind the text; AddWidth widens that
         ' area.
         ControlPaint.DrawBorder(e.Graphics, rect, g_objBorderColor, ButtonBorderStyle.Solid)
-        e.Graphics.FillRectangle(New SolidBrush(BackColor), rect2)
+        Using objBrush As New SolidBrush(BackColor)
+            e.Graphics.FillRectangle(objBrush, rect2)
+        End Using
 
         ' Введите подпись группы, как обычное поле.
-        e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), rect2)
+        Using objBrush As New SolidBrush(ForeColor)
+            e.Graphics.DrawString(Text, Font, objBrush, rect2)
+        End Using
     End Sub
 
 #Region "コントロール定義"

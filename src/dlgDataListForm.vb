@@ -94,8 +94,11 @@ Friend Class dlgDataListForm
         MNU_CHG_REF.Visible = False      '参照形式一括変更機能無効
 
         ' The state is applied after the saved location and size are set, so leaving a maximized
-        ' state returns to those bounds.
-        Me.WindowState = CType(My.Settings.DataList_WindowState, FormWindowState)   'No.15追加
+        ' state returns to those bounds. A minimized state is not restored: the modal list would
+        ' open as an icon.
+        If My.Settings.DataList_WindowState <> FormWindowState.Minimized Then
+            Me.WindowState = CType(My.Settings.DataList_WindowState, FormWindowState)   'No.15追加
+        End If
     End Sub
     '---------------------------------------------------------------------------
     '	機能	：	登録済みパラメータ一覧表示フォームが表示された時

@@ -276,8 +276,9 @@ Friend Class dlgShowExcelForm
 
                 ' The array (intMax + 1 rows by 9 columns) lands on rows 3 to intMax + 3 and
                 ' columns 1 to 9. Here intStartColInfo holds the last row and intStartRowInfo the
-                ' last column; e.g. 5 items give intMax 4, so cells A3:I7.
-                .Range(.Cells(3, 1), .Cells(intStartColInfo, intStartRowInfo)).Value = objDataSet
+                ' last column; e.g. 5 items give intMax 4, so cells A3:I7. An empty list (intMax
+                ' -1) writes no row, since rows 3 to 2 would reach the header row.
+                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intStartColInfo, intStartRowInfo)).Value = objDataSet
 
                 '日付の表示形式
                 .Cells(1, 9).EntireColumn.NumberFormatLocal = "yyyy/MM/dd hh:mm"
@@ -292,8 +293,8 @@ Friend Class dlgShowExcelForm
                 Catch ex As Exception
                 End Try
 
-                ' Sets the height for every data row, 3 through intMax + 3.
-                .Range(.Cells(3, 1), .Cells(intStartColInfo, 1)).EntireRow.RowHeight = 11.25
+                ' Sets the height for every data row, 3 through intMax + 3 (none for an empty list).
+                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intStartColInfo, 1)).EntireRow.RowHeight = 11.25
             End With
             '------------◆
 

@@ -738,6 +738,11 @@ Public Class frmMakeExcelTool1
                             GP_AppendMessage(strErrMsg, strMsg & strItemName & "が不正(" & strData & ")")
                         End Try
                     End If
+                    ' Field 5, the timestamp, must read as a date here, as the load reads it; a
+                    ' blank or missing one is filled at load.
+                    If strREC.GetUpperBound(0) >= 5 AndAlso strREC(5).Length <> 0 AndAlso Date.TryParse(strREC(5), Nothing) = False Then
+                        GP_AppendMessage(strErrMsg, strMsg & "タイムスタンプが不正(" & strREC(5) & ")")
+                    End If
                     '
                 Loop
                 .Close()
@@ -828,6 +833,9 @@ Public Class frmMakeExcelTool1
         ' Grows the table by one slot for each record. The new record always goes at the end.
         ReDim Preserve g_tblMakeExcelData(lngIX)
         aryREC = strREC.Split(vbTab)
+        ' A record may end after field 4 (the import checks no more); the missing fields read as
+        ' empty.
+        If aryREC.GetUpperBound(0) < 7 Then ReDim Preserve aryREC(7)
         With g_tblMakeExcelData(lngIX)
             .SrcFilename = aryREC(0)
             .DstType = Integer.Parse(aryREC(1))

@@ -89,7 +89,8 @@ Module modMakeExcelTool1
             Dim strCircleNo As String = "①②③④⑤⑥⑦⑧⑨⑩⑪⑫⑬⑭⑮⑯⑰⑱⑲⑳"
             For intIx As Integer = 0 To tblMakeExcelData.GetUpperBound(0)
                 strCommitMSG += "-----------------------------------------------------" + vbCrLf
-                strCommitMSG += CStr(strCircleNo(intIx)) + Space(1)
+                ' Past the twentieth circled digit the number is shown in parentheses, as "(21)".
+                strCommitMSG += If(intIx < strCircleNo.Length, CStr(strCircleNo(intIx)), "(" & CStr(intIx + 1) & ")") + Space(1)
                 strCommitMSG += FP_EditMessageSUB(tblMakeExcelData(intIx))
             Next
             strCommitMSG += "-----------------------------------------------------"

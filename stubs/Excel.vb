@@ -274,7 +274,7 @@ Namespace Excel
             g_intColumn2 = intColumn2
         End Sub
 
-        ''' <summary>A two-dimensional array fills the block from its top left cell; any other value fills every cell.</summary>
+        ''' <summary>A two-dimensional array fills the block from its top left cell, and #N/A the cells past its end; any other value fills every cell.</summary>
         Public WriteOnly Property Value As Object
             Set(objValue As Object)
                 Dim aryValue As Array = TryCast(objValue, Array)
@@ -286,6 +286,8 @@ Namespace Excel
                                intColumn - g_intColumn1 <= aryValue.GetUpperBound(1) - aryValue.GetLowerBound(1) Then
                             g_objSheet.g_dicCells(Worksheet.FP_CellKey(intRow, intColumn)) =
                                 aryValue.GetValue(aryValue.GetLowerBound(0) + intRow - g_intRow1, aryValue.GetLowerBound(1) + intColumn - g_intColumn1)
+                        Else
+                            g_objSheet.g_dicCells(Worksheet.FP_CellKey(intRow, intColumn)) = "#N/A"
                         End If
                     Next
                 Next

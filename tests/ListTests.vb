@@ -128,6 +128,16 @@ Public Class ListTests : Inherits ProgramTest
                      aryExcel.SkipWhile(Function(strLine) Not strLine.StartsWith("Excel: Visible")).Skip(1))
     End Sub
 
+    <Fact>
+    Public Sub Job07_NoMatchingRowWritesNothingOverTheHeader()
+        g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx")}
+        Dim objScript As New UiScript()
+        Dim aryExcel() As String = ExcelOutput(Sub() ShowDialog(objScript, New dlgShowExcelForm() With {
+                                                   .prpUseSearch = True, .prpSearchColInfo = 0, .prpSearchMode = 0, .prpSearchNaiyou = "B.xlsx"}))
+
+        Assert.Equal({"Excel: Visible prnMakeExcelTool11 Sheet1"}, aryExcel.SkipWhile(Function(strLine) Not strLine.StartsWith("Excel: Visible")))
+    End Sub
+
     <Theory>
     <InlineData("OPT_REF_NON_ALL", "0,0,0,0")>
     <InlineData("OPT_REF_A1_ALL", "1,1,1,1")>

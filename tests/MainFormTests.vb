@@ -54,6 +54,21 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
+    Public Sub Job11_ImportTakesRecordsOfFiveFields()
+        Dim dtmStart As DateTime = Now.AddSeconds(-1)
+        File.WriteAllLines(Path.Combine(ExportFolder, "MakeExcelTool1.param"), {Record("Book1.xlsx", "0", "Book1.xltx", "pw", "Init.xlsm")})
+        Dim objScript As UiScript = MainScript()
+        objScript.When(Of frmMakeExcelTool1)(Sub(objMain) objMain.MNU_IMPORT.PerformClick()).Answer(DialogResult.Yes).When(Of Form)(AddressOf AcceptFileDialog)
+        objScript.When(Of frmMakeExcelTool1)(Sub(objMain) objMain.Close())
+        RunMain(objScript)
+
+        Dim typData As g_typMakeExcelData = g_tblMakeExcelData.Single()
+        Assert.Equal({"Book1.xltx", "pw", "Init.xlsm", "", "False", "0"},
+                     {typData.DstFilename, typData.DstPassword, typData.InitFilename, typData.DstPassword2, typData.DstReadOnly.ToString(), typData.ReferenceStyle.ToString()})
+        Assert.InRange(typData.UpdateTime, dtmStart, Now)
+    End Sub
+
+    <Fact>
     Public Sub Job11_ImportListsEveryBadLineAndKeepsTheTable_EmptyFileReported()
         ProgramMy.MySettings.Default.MakeExcelData = RecordA
         Dim strImport As String = Path.Combine(ExportFolder, "MakeExcelTool1.param")

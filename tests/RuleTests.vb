@@ -41,6 +41,8 @@ Public Class RuleTests : Inherits ProgramTest
                      strLine & vbCrLf & "② ワークブック「Copy.xlsx」を作成します。" & vbCrLf & "初期化マクロは「Init.xlsm」です。" & vbCrLf &
                      strLine & vbCrLf & strTail,
                      FP_EditCommitMSG({Entry(strSource, 1, "Book.xlam"), Entry(strSource, 2, "Copy.xlsx", strInit:="Init.xlsm")}))
+        Assert.Contains(strLine & vbCrLf & "(21) アドイン「Book21.xlam」を作成します。",
+                        FP_EditCommitMSG(Enumerable.Range(1, 21).Select(Function(intNo) Entry(strSource, 1, "Book" & intNo & ".xlam")).ToArray()))
     End Sub
 
 End Class
