@@ -1,4 +1,4 @@
-''' <summary>Jobs that make files through Excel (its stand-in here), and the rules under them.</summary>
+''' <summary>Making files through Excel (its stand-in here), and the rules under it.</summary>
 Public Class CreationTests : Inherits ProgramTest
 
     Private Shared Sub DropOnMain(ByVal objScript As UiScript, ByVal ParamArray aryPath() As String)
@@ -16,7 +16,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job02_NewWorkbookDroppedIsEnteredMadeAndStored_NonWorkbookWarned()
+    Public Sub NewWorkbookDroppedIsEnteredMadeAndStored_NonWorkbookWarned()
         Dim strText As String = NewBook(BookFolder, "Notes.txt")
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         Dim objScript As UiScript = MainScript()
@@ -44,7 +44,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job03_RegisteredWorkbookMakesEveryCheckedEntry()
+    Public Sub RegisteredWorkbookMakesEveryCheckedEntry()
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         SaveEntries(Entry("Book.xlsx", 0, "Book.xltx"), Entry("Other.xlsx", 0, "Other.xltx"), Entry("Book.xlsx", 2, "Book2.xlsm", strPassword2:="w"))
         Dim strTitle As String = Nothing
@@ -68,7 +68,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job03_AddOnTheSelectionOpensANewEntry()
+    Public Sub AddOnTheSelectionOpensANewEntry()
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         SaveEntries(Entry("Book.xlsx", 0, "Book.xltx"))
         Dim objScript As UiScript = MainScript()
@@ -86,7 +86,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job04_InitMacroRunsOnTheTargetBeforeTheSave()
+    Public Sub InitMacroRunsOnTheTargetBeforeTheSave()
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         NewBook(MacroFolder, "Init.xlsm")
         SaveEntries(Entry("Book.xlsx", 0, "Book.xltx", strInit:="Init.xlsm"))
@@ -108,7 +108,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_FailedInitMacroStopsTheSave()
+    Public Sub FailedInitMacroStopsTheSave()
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         Dim objMaker As New clsMakeTemplateAddin With {.prpProgressBar = New ProgressBar(),
                                                        .prpMakeExcelData = Entry(strBook, 0, "Book.xltx", strInit:="Missing.xlsm")}
@@ -122,7 +122,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job04_Rules_MacroBookCheckedForFolderFileAndExtension()
+    Public Sub MacroBookCheckedForFolderFileAndExtension()
         NewBook(MacroFolder, "Init.xlsm")
         NewBook(MacroFolder, "Plain.xlsx")
         Dim aryResult(3) As Boolean
@@ -140,7 +140,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_FileFormatFollowsTheDestinationExtension()
+    Public Sub FileFormatFollowsTheDestinationExtension()
         Dim strBook As String = NewBook(BookFolder, "Book.xlsx")
         Dim dicFormat As New Dictionary(Of String, Integer) From {{".xlt", 17}, {".xltx", 54}, {".xltm", 53}, {".xla", 18}, {".hox", 18},
                                                                   {".XLAM", 55}, {".xls", 56}, {".xlsx", 51}, {".xlsm", 52}, {".xlsb", 50}}
@@ -153,7 +153,7 @@ Public Class CreationTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_GetWorkbookReportsAMissingFileAndOpensATemplateAsANewBook()
+    Public Sub GetWorkbookReportsAMissingFileAndOpensATemplateAsANewBook()
         Dim strTemplate As String = NewBook(BookFolder, "List.xltx")
         Dim strBook As String = NewBook(BookFolder, "Data.xlsx")
         Dim strMissing As String = Path.Combine(BookFolder, "None.xlsx")

@@ -13,7 +13,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Function
 
     <Fact>
-    Public Sub Job09_MacroFolderStored_UnchangedEmptyAndMissingReported()
+    Public Sub MacroFolderStored_UnchangedEmptyAndMissingReported()
         Dim strFolder As String = NewFolder()
         Dim objScript As New UiScript()
         objScript.When(Of dlgChangeMacroPath)(Sub(objDialog) objDialog.BTN_OK.PerformClick()).Answer(DialogResult.OK)
@@ -36,7 +36,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job20_MessageBoxAnswersThePressedButton_CloseBoxGivesTheCancelButtonsResult()
+    Public Sub MessageBoxAnswersThePressedButton_CloseBoxGivesTheCancelButtonsResult()
         Dim aryResult(3) As DialogResult
         Dim strShown As String = Nothing
         Dim objScript As New UiScript()
@@ -61,7 +61,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job20_CaptionedBoxShowsTheCallersCaptionsAndGuide()
+    Public Sub CaptionedBoxShowsTheCallersCaptionsAndGuide()
         Dim aryResult(1) As DialogResult
         Dim aryCaptions() As String = Nothing
         Dim strGuide As String = Nothing
@@ -83,7 +83,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job20_TimedBoxClosesItselfWithTheDefaultButton()
+    Public Sub TimedBoxClosesItselfWithTheDefaultButton()
         Dim intResult As DialogResult
         Dim objWatch As Stopwatch = Stopwatch.StartNew()
         Call New UiScript().Run(Sub() intResult = MessageBox2.DialogShowTm(Nothing, "処理しました。", 300, "題", MessageBoxButtons.YesNo,
@@ -94,7 +94,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_EntryCheck_TypeNameCharactersExtensionSourceNameAndDuplicate()
+    Public Sub EntryCheck_TypeNameCharactersExtensionSourceNameAndDuplicate()
         g_tblMakeExcelData = {Entry("Book.xlsx", 0, "Dup.xltx")}
         Dim objScript As New UiScript()
         For Each aryCase() As String In {({"", ""}), ({"OPT_TEMPLATE", "a/b.xltx"}), ({"OPT_WORKBOOK", "book.XLSX"}),
@@ -116,7 +116,7 @@ Public Class DialogTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_DefaultDestinationNamePerTypeAndSourceExtension()
+    Public Sub DefaultDestinationNamePerTypeAndSourceExtension()
         Dim dicNames As New Dictionary(Of String, String())
         For Each strSource As String In {"Sales(v2).xlsm", "Plain.xls", "Data.xlsx"}
             Dim lstNames As New List(Of String)

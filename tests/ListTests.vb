@@ -1,6 +1,6 @@
 Imports System.Globalization
 
-''' <summary>Jobs of the registration list: edit and delete, its columns, search, Excel output and the bulk reference style.</summary>
+''' <summary>The registration list: edit and delete, its columns, search, Excel output and the bulk reference style.</summary>
 Public Class ListTests : Inherits ProgramTest
 
     Private Shared Sub ClickRow(ByVal objList As dlgDataListForm, ByVal intRow As Integer)
@@ -13,7 +13,7 @@ Public Class ListTests : Inherits ProgramTest
     End Function
 
     <Fact>
-    Public Sub Job05_RowEditedThenDeletedAndTheRestRenumbered()
+    Public Sub RowEditedThenDeletedAndTheRestRenumbered()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx"), Entry("B.xlsx", 1, "B.xla"), Entry("C.xlsx", 2, "C.xlsm")}
         Dim aryAfterEdit() As String = Nothing, aryIndex() As String = Nothing, aryAfterDelete() As String = Nothing
         Dim objScript As New UiScript()
@@ -40,7 +40,7 @@ Public Class ListTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job05_ListKeepsColumnsAndPlace_ResetRestoresTheDesign()
+    Public Sub ListKeepsColumnsAndPlace_ResetRestoresTheDesign()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx")}
         With ProgramMy.MySettings.Default
             .DataList_Width = "30,100,80,150,30,200,145"
@@ -74,7 +74,7 @@ Public Class ListTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job06_SearchFiltersTheList_MissingChoicesReported()
+    Public Sub SearchFiltersTheList_MissingChoicesReported()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx"), Entry("B.xlsx", 1, "B.xla"), Entry("C.xlsx", 0, "C.xlt")}
         Dim aryShown() As String = Nothing
         Dim strCount As String = Nothing
@@ -103,7 +103,7 @@ Public Class ListTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job07_ShownRowsWrittenToExcelFromRow3()
+    Public Sub ShownRowsWrittenToExcelFromRow3()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx", strPassword:="p"), Entry("B.xlsx", 1, "B.xla", strInit:="Init.xlsm", blnReadOnly:=True),
                               Entry("C.xlsx", 2, "C.xlsm", strPassword2:="w")}
         Dim aryCaptions() As String = Nothing
@@ -129,7 +129,7 @@ Public Class ListTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job07_NoMatchingRowWritesNothingOverTheHeader()
+    Public Sub NoMatchingRowWritesNothingOverTheHeader()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx")}
         Dim objScript As New UiScript()
         Dim aryExcel() As String = ExcelOutput(Sub() ShowDialog(objScript, New dlgShowExcelForm() With {
@@ -145,7 +145,7 @@ Public Class ListTests : Inherits ProgramTest
     <InlineData("OPT_REF_A1_SEL", "1,1,2,1")>
     <InlineData("OPT_REF_R1C1_SEL", "2,1,2,2")>
     <InlineData("OPT_REF_NON_SEL", "0,0,0,2")>
-    Public Sub Job08_BulkReferenceStyleChangesTheNamedEntries(ByVal strOption As String, ByVal strExpected As String)
+    Public Sub BulkReferenceStyleChangesTheNamedEntries(ByVal strOption As String, ByVal strExpected As String)
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx", intReference:=0), Entry("B.xlsx", 0, "B.xltx", "Init.xlsm", 1),
                               Entry("C.xlsx", 0, "C.xltx", "Init.xlsm", 2), Entry("D.xlsx", 0, "D.xltx", intReference:=2)}
         Dim objScript As New UiScript()
@@ -160,7 +160,7 @@ Public Class ListTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job08_NoChoiceIsReported()
+    Public Sub NoChoiceIsReported()
         g_tblMakeExcelData = {Entry("A.xlsx", 0, "A.xltx", intReference:=1)}
         Dim objScript As New UiScript()
         objScript.When(Of dlgChangeReferenceStyle)(Sub(objDialog)

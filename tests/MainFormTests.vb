@@ -2,14 +2,14 @@ Imports System.Collections.ObjectModel
 Imports System.Reflection
 Imports Microsoft.VisualBasic.ApplicationServices
 
-''' <summary>Jobs of the main window: start, menus, later launch and the save at close.</summary>
+''' <summary>The main window: start, menus, later launch and the save at close.</summary>
 Public Class MainFormTests : Inherits ProgramTest
 
     Private Shared ReadOnly RecordA As String = Record("Book1.xlsx", "0", "Book1.xltx", "", "", SavedTime.ToString(), "", "", "0")
     Private Shared ReadOnly RecordB As String = Record("Book2.xlsm", "1", "Book2.xlam", "pw", "Init.xlsm", SavedTime.ToString(), "", "TRUE", "2")
 
     <Fact>
-    Public Sub Job01_StartLoadsSavedEntriesAtSavedPlace()
+    Public Sub StartLoadsSavedEntriesAtSavedPlace()
         ProgramMy.MySettings.Default.MakeExcelData = RecordA & vbNewLine & RecordB
         ProgramMy.MySettings.Default.FormLocation = New Point(200, 150)
         Dim objLocation As Point
@@ -28,7 +28,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job10_11_ImportedTableExportsAsTheSameRecords()
+    Public Sub ImportedTableExportsAsTheSameRecords()
         Dim strImport As String = Path.Combine(ExportFolder, "MakeExcelTool1.param")
         File.WriteAllLines(strImport, {RecordA, RecordB})
         Dim blnMenusBefore, blnMenusAfter As Boolean
@@ -54,7 +54,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job11_ImportTakesRecordsOfFiveFields()
+    Public Sub ImportTakesRecordsOfFiveFields()
         Dim dtmStart As DateTime = Now.AddSeconds(-1)
         File.WriteAllLines(Path.Combine(ExportFolder, "MakeExcelTool1.param"), {Record("Book1.xlsx", "0", "Book1.xltx", "pw", "Init.xlsm")})
         Dim objScript As UiScript = MainScript()
@@ -69,7 +69,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job11_ImportListsEveryBadLineAndKeepsTheTable_EmptyFileReported()
+    Public Sub ImportListsEveryBadLineAndKeepsTheTable_EmptyFileReported()
         ProgramMy.MySettings.Default.MakeExcelData = RecordA
         Dim strImport As String = Path.Combine(ExportFolder, "MakeExcelTool1.param")
         File.WriteAllLines(strImport, {Record("Bad.txt", "0", "Bad.xltx", "", "", "", "", "", "0"),
@@ -99,7 +99,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Rules_SavedRecordLayout_ShortRecordBlankTimeAndReadOnlyText()
+    Public Sub SavedRecordLayout_ShortRecordBlankTimeAndReadOnlyText()
         Dim dtmStart As DateTime = Now.AddSeconds(-1)
         ProgramMy.MySettings.Default.MakeExcelData = String.Join(vbNewLine, {
             "Short.xlsx" & vbTab & "0" & vbTab & "Short.xltx" & vbTab & vbTab & vbTab & SavedTime.ToString() & vbTab & vbTab & "TRUE",
@@ -116,7 +116,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job12_InitialiseAfterAChangeLeavesNoEntries()
+    Public Sub InitialiseAfterAChangeLeavesNoEntries()
         ProgramMy.MySettings.Default.MakeExcelData = RecordA
         Dim objScript As UiScript = MainScript()
         objScript.When(Of frmMakeExcelTool1)(Sub(objMain)
@@ -130,7 +130,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job13_ShortcutWrittenOnTheDesktop_ExistingOneKeptAndReported()
+    Public Sub ShortcutWrittenOnTheDesktop_ExistingOneKeptAndReported()
         Dim strDesktop As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         Directory.CreateDirectory(strDesktop)
         Dim strShortcut As String = Path.Combine(strDesktop, "Excelテンプレート・アドイン作成.lnk")
@@ -156,7 +156,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job14_VersionShowsTheProjectFacts()
+    Public Sub VersionShowsTheProjectFacts()
         Dim aryShown() As String = Nothing
         Dim objScript As UiScript = MainScript()
         objScript.When(Of frmMakeExcelTool1)(Sub(objMain) objMain.MNU_VERSION.PerformClick())
@@ -177,7 +177,7 @@ Public Class MainFormTests : Inherits ProgramTest
 
     ''' <summary>Under Mono the shell opens no document, so each menu shows its warning; the files are where the code looks.</summary>
     <Fact>
-    Public Sub Job15_16_OverviewAndMacroBookTemplateMenus()
+    Public Sub OverviewAndMacroBookTemplateMenus()
         Dim objScript As UiScript = MainScript()
         objScript.When(Of frmMakeExcelTool1)(Sub(objMain) objMain.MNU_HELP.PerformClick()).Answer(DialogResult.OK)
         objScript.When(Of frmMakeExcelTool1)(Sub(objMain) objMain.MNU_MAKE_MACROBOOK.PerformClick()).Answer(DialogResult.OK)
@@ -190,7 +190,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job17_LaterLaunchHandsItsWorkbookToTheRunningWindow()
+    Public Sub LaterLaunchHandsItsWorkbookToTheRunningWindow()
         Dim strBook As String = NewBook(BookFolder, "Later.xlsx")
         Dim strShownSource As String = Nothing
         Dim objScript As UiScript = MainScript()
@@ -213,7 +213,7 @@ Public Class MainFormTests : Inherits ProgramTest
     End Sub
 
     <Fact>
-    Public Sub Job18_CloseSavesPlaceFoldersAndChangedEntries()
+    Public Sub CloseSavesPlaceFoldersAndChangedEntries()
         ProgramMy.MySettings.Default.MakeExcelData = RecordA
         Dim objScript As UiScript = MainScript()
         objScript.When(Of frmMakeExcelTool1)(Sub(objMain)

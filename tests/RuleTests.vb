@@ -1,4 +1,4 @@
-''' <summary>The module rules the jobs rest on: the search filter, the shortened folder name and the confirmation text.</summary>
+''' <summary>The module rules: the search filter, the shortened folder name and the confirmation text.</summary>
 Public Class RuleTests : Inherits ProgramTest
 
     <Theory>
@@ -11,7 +11,7 @@ Public Class RuleTests : Inherits ProgramTest
     <InlineData(True, 2, 5, ".xlsm", "0,2")>
     <InlineData(True, 0, 6, "mm", "2")>
     <InlineData(True, 0, 7, "a", "")>
-    Public Sub Rules_ItemNoList_EightModesOnThreeColumns(ByVal blnUseSearch As Boolean, ByVal intColumn As Integer, ByVal intMode As Integer,
+    Public Sub ItemNoList_EightModesOnThreeColumns(ByVal blnUseSearch As Boolean, ByVal intColumn As Integer, ByVal intMode As Integer,
                                                          ByVal strText As String, ByVal strExpected As String)
         g_tblMakeExcelData = {Entry("Alpha.xlsx", 0, "alpha.xltx"), Entry("Beta.xlsm", 1, "Beta.xlam", "init.xlsm"), Entry("Gamma.xls", 2, "Gamma2.xls")}
 
@@ -23,12 +23,12 @@ Public Class RuleTests : Inherits ProgramTest
     <InlineData("/aaaa/bbbb/cccc/dddd", 16, "/...\cccc/dddd")>
     <InlineData("//server/share/folder/file", 20, "//server/...\file")>
     <InlineData("/aaaa/bbbb/cccc/dddd", 5, "/...\dddd")>
-    Public Sub Rules_DisplayPathDropsLeadingFoldersUntilItFits(ByVal strPath As String, ByVal intSize As Integer, ByVal strExpected As String)
+    Public Sub DisplayPathDropsLeadingFoldersUntilItFits(ByVal strPath As String, ByVal intSize As Integer, ByVal strExpected As String)
         Assert.Equal(strExpected, FP_GetDispPathName(strPath, intSize))
     End Sub
 
     <Fact>
-    Public Sub Rules_CommitMessageForOneAndForSeveralEntries()
+    Public Sub CommitMessageForOneAndForSeveralEntries()
         Dim strSource As String = Path.Combine(BookFolder, "Book.xlsx")
         Dim strTail As String = "保存先は" & vbCrLf & BookFolder & vbCrLf & "です。" & vbCrLf &
                                 "同じ名前のファイルが既に存在している場合は上書きされます。" & vbCrLf & vbCrLf & "よろしいですね。" & vbCrLf
