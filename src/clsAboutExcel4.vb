@@ -276,7 +276,7 @@ ExitProc:
         If objWbk IsNot Nothing AndAlso blnOmitQuit = False Then
             Try
                 With objExcel
-                    .Calculation = -4105S 'ExcelInstance.xlCalculationAutomatic
+                    .Calculation = xlCalculationAutomatic
                     .ScreenUpdating = True
                 End With
                 ' Setting Saved to True and calling Close(False) discard the edits without a save
@@ -308,8 +308,8 @@ ExitProc:
             Else    'goExcel.Visible=Falseのままだと閉じたはずのgoWbkが残る
                 objExcel.Visible = True
                 '最小化の場合
-                If objExcel.WindowState = -4140S Then
-                    objExcel.WindowState = -4143S 'xlNormal
+                If objExcel.WindowState = xlMinimized Then
+                    objExcel.WindowState = xlNormal
                 End If
                 Call ExcelStartScreenUpdate(objExcel)
             End If
@@ -354,10 +354,10 @@ ExitProc:  'リソース開放
     '@機能:ExcelのEnableEventsをFALSEに変更
     Friend Sub ExcelStopScreenUpdate(ByRef objExcel As Object)
         ' Nothing here saves the previous settings. ExcelStartScreenUpdate sets them back to fixed
-        ' values: calculation -4105 (automatic), with events and screen updating on.
+        ' values: calculation automatic, with events and screen updating on.
         With objExcel
             .ScreenUpdating = False
-            .Calculation = -4135S
+            .Calculation = xlCalculationManual
             .EnableEvents = False
         End With
     End Sub
@@ -365,7 +365,7 @@ ExitProc:  'リソース開放
     '@機能:ExcelのEnableEventsをTRUEに戻す
     Friend Sub ExcelStartScreenUpdate(ByRef objExcel As Object)
         With objExcel
-            .Calculation = -4105S
+            .Calculation = xlCalculationAutomatic
             .EnableEvents = True
             .ScreenUpdating = True
         End With

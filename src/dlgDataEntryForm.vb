@@ -601,7 +601,7 @@ Friend Class dlgDataEntryForm
                 Dim strMsg As String
 
                 ' # メッセージを作成
-                strMsg = "表示されている内容を削除します。" & Chr(&HD) & Chr(&HA) & Chr(&HD) & Chr(&HA)
+                strMsg = "表示されている内容を削除します。" & vbCrLf & vbCrLf
                 strMsg &= "よろしいですね。"
 
                 ' # 確認
@@ -637,7 +637,7 @@ Friend Class dlgDataEntryForm
                     modMakeExcelTool1.g_swNeedUpdate = True
 
                     ' # アップデートモード　0:初期値  1:登録のみ(新規追加)  2:登録のみ(既存修正)  9:削除
-                    g_intUpdateMode = 9
+                    g_intUpdateMode = eUPDATE_MODE.Delete
 
                     ' # フォームを閉じようとしたときにデータオブジェクトの更新が必要か確認するクラス
                     g_clsNotUpdate.NotUpdate = False
@@ -750,7 +750,7 @@ Friend Class dlgDataEntryForm
                         g_intUpdateMode = 1
                     Else
                         ' # アップデートモード　0:初期値  1:登録のみ(新規追加)  2:登録のみ(既存修正)  9:削除
-                        g_intUpdateMode = 2
+                        g_intUpdateMode = eUPDATE_MODE.Henkou
                     End If
 
                     ' # ファイル名はファイル名のみとする(フォルダは共通のパスを使用する)
@@ -1010,13 +1010,13 @@ Friend Class dlgDataEntryForm
             Select Case True
 
                 Case OPT_REF_A1.Checked
-                    .ReferenceStyle = 1     ' A1参照形式
+                    .ReferenceStyle = Ekind_ReferenceStyle.RefA1
 
                 Case OPT_REF_R1C1.Checked
-                    .ReferenceStyle = 2     ' R1C1参照形式
+                    .ReferenceStyle = Ekind_ReferenceStyle.RefR1C1
 
                 Case Else
-                    .ReferenceStyle = 0     ' 変更しない
+                    .ReferenceStyle = Ekind_ReferenceStyle.RefN
 
             End Select
 
@@ -1138,10 +1138,10 @@ Friend Class dlgDataEntryForm
             '------------------------------------------------------------------------------------------
             Select Case .ReferenceStyle
 
-                Case 1
+                Case Ekind_ReferenceStyle.RefA1
                     OPT_REF_A1.Checked = True
 
-                Case 2
+                Case Ekind_ReferenceStyle.RefR1C1
                     OPT_REF_R1C1.Checked = True
 
                 Case Else

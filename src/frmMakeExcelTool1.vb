@@ -817,7 +817,7 @@ Public Class frmMakeExcelTool1
         End If
         ' The trailing tab makes Split return ten pieces, the last one empty. GP_SetExportRec
         ' ignores that piece.
-        strREC = strREC & typParams.ReferenceStyle.ToString & vbTab     ' 変換後参照方式(0=A1形式, 1=R1C1形式)
+        strREC = strREC & typParams.ReferenceStyle.ToString & vbTab     ' 変換後参照方式(0=変更しない, 1=A1形式, 2=R1C1形式)
         '
         FP_GetExportRec = strREC
         '
@@ -855,13 +855,13 @@ Public Class frmMakeExcelTool1
             ' Only the exact text "TRUE" means read-only. Any other value, including "True", reads
             ' as False.
             .DstReadOnly = (String.Empty & aryREC(7)) = "TRUE"
-            ' Records with fewer than nine fields get A1 style (0). Prefixing "0" turns an empty
-            ' field into "0": "" gives 0 and "1" gives "01", which is 1. A value that cannot be
-            ' parsed falls back to 0.
+            ' Records with fewer than nine fields leave the reference style unchanged (0). Prefixing
+            ' "0" turns an empty field into "0": "" gives 0 and "1" gives "01", which is 1. A value
+            ' that cannot be parsed falls back to 0.
             If aryREC.GetUpperBound(0) < 8 Then
-                .ReferenceStyle = 0                     ' 変換後参照方式(0=A1形式, 1=R1C1形式)
-            ElseIf Integer.TryParse("0" & aryREC(8), .ReferenceStyle) = False Then   ' 変換後参照方式(0=A1形式, 1=R1C1形式)
-                .ReferenceStyle = 0
+                .ReferenceStyle = Ekind_ReferenceStyle.RefN
+            ElseIf Integer.TryParse("0" & aryREC(8), .ReferenceStyle) = False Then   ' 変換後参照方式(0=変更しない, 1=A1形式, 2=R1C1形式)
+                .ReferenceStyle = Ekind_ReferenceStyle.RefN
             End If
         End With
         '
