@@ -17,14 +17,13 @@ Public Class ColoredGroupBox1 : Inherits GroupBox
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim Size As Size = TextRenderer.MeasureText(MyBase.Text, Font)
-        Dim objTextSize As Size = Size
+        Dim objTextSize As Size = TextRenderer.MeasureText(MyBase.Text, Font)
         Dim textHeight As Integer
         Dim textWidth As Integer
 
         If MyBase.Text.Length <> 0 Then
-            textHeight = Size.Height
-            textWidth = Size.Width
+            textHeight = objTextSize.Height
+            textWidth = objTextSize.Width
         Else
             ' With no caption, AdjustHeight stands in for the text height, which puts the top
             ' border at 5 px by default.

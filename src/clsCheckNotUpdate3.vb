@@ -28,7 +28,7 @@ Friend Class clsCheckNotUpdate3
         g_objOwnerForm = objOwner
 
         ' Late bound: objOwner needs a Text property, which becomes the dialog title.
-        g_cnsProgTitle = CType(objOwner, Object).Text
+        g_cnsProgTitle = objOwner.Text
         g_objOmitDoubleClick = objOmitDoubleClick
 
         If tblOmitControlNm IsNot Nothing Then
@@ -53,7 +53,7 @@ Friend Class clsCheckNotUpdate3
     Private Sub GP_ControlsAddHandler(ByVal objContainer As Object)
         Dim objItem As Control
 
-        For Each objItem In CType(objContainer.Controls, IEnumerable)
+        For Each objItem In objContainer.Controls
 
             '除外コントロール名チェック
             If Array.IndexOf(g_tblOmitControlNm, objItem.Name) >= 0 Then Continue For

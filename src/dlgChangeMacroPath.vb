@@ -39,7 +39,7 @@ Friend Class dlgChangeMacroPath
     Private Sub Form_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
         '   ドラッグした物がファイルの場合
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            Dim strItems() As String = CType(CType(e.Data.GetData(DataFormats.FileDrop), String()).Clone(), String())
+            Dim strItems() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
             ' This tells the drag source nothing was copied or moved, since only the path text is
             ' taken.
             e.Effect = DragDropEffects.None
@@ -155,7 +155,7 @@ Friend Class dlgChangeMacroPath
         If Not FP_CheckForm() Then Exit Sub
 
         '   メモリー変数更新
-        g_strInitMacroPathname = TXT_PATHNAME.Text.ToString.Trim
+        g_strInitMacroPathname = TXT_PATHNAME.Text.Trim
 
         '   書き戻し情報変更
         My.Settings.InitMacroPathname = g_strInitMacroPathname
@@ -174,7 +174,7 @@ Friend Class dlgChangeMacroPath
         Dim strWork As String = String.Empty
 
         '   テクストボックス値取り出し=前後の空文字削除
-        Dim strPathName As String = TXT_PATHNAME.Text.ToString.Trim
+        Dim strPathName As String = TXT_PATHNAME.Text.Trim
 
         '   入力有無チェック
         If strPathName.Length = 0 Then

@@ -8,10 +8,9 @@ Friend Class dlgChangeReferenceStyle
 
         ' DPIに基づくフォームサイズ調整を行う(DPI値は96をサポートする)
         If Not Me.DesignMode Then
-            Dim myForm As System.Windows.Forms.Form = Me
             ' Created only outside design mode, so in the designer g_objOmitDoubleClick stays
             ' Nothing.
-            g_objOmitDoubleClick = New clsOmitDoubleClick2(myForm, True, g_blnEnabledODC)
+            g_objOmitDoubleClick = New clsOmitDoubleClick2(Me, True, g_blnEnabledODC)
             GP_AdjustFormSizeByDpi(Me)
         End If
 

@@ -501,12 +501,12 @@ Friend Class dlgDataEntryForm
         Dim dirname As String = String.Empty
         Dim filename As String = String.Empty
 
-        If TXT_MACRO_FILENAME.Text.ToString.Trim.Length <> 0 Then
+        If TXT_MACRO_FILENAME.Text.Trim.Length <> 0 Then
             ' 初期化マクロブック のファイル名が設定されている
 
             Dim strFilename As String
 
-            strFilename = TXT_MACRO_FILENAME.Text.ToString.Trim
+            strFilename = TXT_MACRO_FILENAME.Text.Trim
 
             ' Absolute means a UNC path, or a drive path with at least one character after "X:\".
             ' Anything else is a bare name.
@@ -632,7 +632,7 @@ Friend Class dlgDataEntryForm
 
                     ' Rows after g_tblIx move down by one, so any index held for them elsewhere no
                     ' longer fits.
-                    modMakeExcelTool1.g_tblMakeExcelData = CType(tblMakeExcelData.Clone, modMakeExcelTool1.g_typMakeExcelData())
+                    modMakeExcelTool1.g_tblMakeExcelData = tblMakeExcelData
                     ' データテーブルの書き込みがいる設定を行なう
                     modMakeExcelTool1.g_swNeedUpdate = True
 
@@ -816,7 +816,7 @@ Friend Class dlgDataEntryForm
 
         ' # 作成先ファイル名などを取得
         strSrcFilename = IO.Path.GetFileName(g_strBookFullname)                     ' 作成元ファイル名
-        strDstFilename = TXT_DST_FILENAME.Text.ToString.Trim                        ' 作成先ファイル名
+        strDstFilename = TXT_DST_FILENAME.Text.Trim                                 ' 作成先ファイル名
         ' # 作成先ファイル名のエラーチェック
         '   ファイル名が入力されているか
         If strDstFilename.Length = 0 Then
@@ -928,11 +928,11 @@ Friend Class dlgDataEntryForm
         End If
 
         ' # 初期化マクロブックの指定がある場合はその有効性を確認
-        If TXT_MACRO_FILENAME.Text.ToString.Trim.Length <> 0 Then
+        If TXT_MACRO_FILENAME.Text.Trim.Length <> 0 Then
 
             ' The initialising macro book is checked last, and its result is the result of the
             ' whole check.
-            Return modMakeExcelTool1.FP_CheckInitFilename(Me, TXT_MACRO_FILENAME.Text.ToString.Trim)
+            Return modMakeExcelTool1.FP_CheckInitFilename(Me, TXT_MACRO_FILENAME.Text.Trim)
 
         End If
 
@@ -982,17 +982,17 @@ Friend Class dlgDataEntryForm
             '------------------------------------------------------------------------------------------
             ' # 作成先ファイル名
             '------------------------------------------------------------------------------------------
-            .DstFilename = TXT_DST_FILENAME.Text.ToString.Trim
+            .DstFilename = TXT_DST_FILENAME.Text.Trim
 
             '------------------------------------------------------------------------------------------
             ' # 読み取りパスワード
             '------------------------------------------------------------------------------------------
-            .DstPassword = TXT_PASSWORD.Text.ToString.Trim
+            .DstPassword = TXT_PASSWORD.Text.Trim
 
             '------------------------------------------------------------------------------------------
             ' # 書き込みパスワード
             '------------------------------------------------------------------------------------------
-            .DstPassword2 = TXT_PASSWORD2.Text.ToString.Trim
+            .DstPassword2 = TXT_PASSWORD2.Text.Trim
 
             '------------------------------------------------------------------------------------------
             ' # 読み取り専用を推奨するか
@@ -1002,7 +1002,7 @@ Friend Class dlgDataEntryForm
             '------------------------------------------------------------------------------------------
             ' # 初期化マクロブック
             '------------------------------------------------------------------------------------------
-            .InitFilename = TXT_MACRO_FILENAME.Text.ToString.Trim
+            .InitFilename = TXT_MACRO_FILENAME.Text.Trim
 
             '------------------------------------------------------------------------------------------
             ' # 参照形式
@@ -1270,7 +1270,6 @@ Friend Class dlgDataEntryForm
             ' Fills in the target name only for a new entry, so a stored name is never
             ' overwritten.
             Dim strDefName As String
-            Dim strDefName2 As String
             Dim intCutIxa As Int32
 
             '--------------------------------------------------------------------------------------------------------
@@ -1283,15 +1282,13 @@ Friend Class dlgDataEntryForm
             '--------------------------------------------------------------------------------------------------------
             strDefName = IO.Path.GetFileNameWithoutExtension(g_strBookFullname)
 
-            strDefName2 = strDefName
             ' ( 以前を使用
             If strDefName.Contains("(") Then
                 intCutIxa = strDefName.IndexOf("(")
                 ' Text from the first "(" onward is dropped. Example: "Sales(v2).xlsm" gives
                 ' "Sales". A name that starts with "(" leaves only the extension.
-                strDefName2 = strDefName.Substring(0, intCutIxa)
+                strDefName = strDefName.Substring(0, intCutIxa)
             End If
-            strDefName = strDefName2
 
             '--------------------------------------------------------------------------------------------------------
             ' タイプ別デフォルト作成先ファイル名を与える

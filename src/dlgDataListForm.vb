@@ -268,7 +268,7 @@ Friend Class dlgDataListForm
                     dlgShowExcelForm.prpSearchMode = g_intSearchMode        '検索モード
                     dlgShowExcelForm.prpSearchNaiyou = g_strSearchNaiyou    '検索内容
                     dlgShowExcelForm.prpExcelTemplateNew = True     '新規Excelテンプレートか？
-                    dlgShowExcelForm.prpNewInstance = If(dlgRet = DialogResult.Yes, True, False)    '新しいプロセスで生成するか？
+                    dlgShowExcelForm.prpNewInstance = (dlgRet = DialogResult.Yes)    '新しいプロセスで生成するか？
                     Call dlgShowExcelForm.ShowDialog(Me)
                 End Using
             End If
@@ -386,8 +386,7 @@ Friend Class dlgDataListForm
                 .prpTblIx = tblIx
                 .prpBookFullname = ""
                 Call .ShowDialog(Me)
-                Dim intUpdateMode As Integer = .prpUpdateMode
-                Select Case intUpdateMode
+                Select Case .prpUpdateMode
                     Case eUPDATE_MODE.Henkou    '登録データ更新あり
                         GP_EditDGVRow(intRow, tblIx)                        '一覧の１行を編集する
                     Case eUPDATE_MODE.Delete    '登録データを削除する

@@ -129,7 +129,7 @@ Friend Class dlgSearchForm
         g_intSearchColInfo = Me.CBO_KOUMOKU.SelectedIndex
         g_intSearchMode = Me.CBO_JOKEN.SelectedIndex
         ' Stored trimmed, matching the trimmed length check in FP_CheckForm.
-        g_strSearchNaiyou = Me.TXT_NAIYOU.Text.ToString().Trim
+        g_strSearchNaiyou = Me.TXT_NAIYOU.Text.Trim
         g_blnReturnValue = True
         Me.Close()
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -148,7 +148,7 @@ Friend Class dlgSearchForm
         End If
         ' Index 2 is the third item field, the only one allowed an empty value; the other two need
         ' non-blank text after trimming.
-        If Me.CBO_KOUMOKU.SelectedIndex <> 2 AndAlso Me.TXT_NAIYOU.Text.ToString.Trim.Length = 0 Then
+        If Me.CBO_KOUMOKU.SelectedIndex <> 2 AndAlso Me.TXT_NAIYOU.Text.Trim.Length = 0 Then
             Call GP_AppendMessage(strMSG, "「内容」が指定されていません。")
         End If
         If strMSG.Length <> 0 Then

@@ -659,7 +659,7 @@ Public Class frmMakeExcelTool1
                     End If
                     '
                     strItemName = "ワークブックファイル名"
-                    strData = strREC(0).ToString
+                    strData = strREC(0)
                     If strData.Length = 0 Then
                         GP_AppendMessage(strErrMsg, strMsg & strItemName & "がブランク")
                     Else
@@ -679,7 +679,7 @@ Public Class frmMakeExcelTool1
                     ' lngType stays 0 unless the field is exactly "0", "1" or "2". So the
                     ' g_tblDstTypeJ index below is always 0, 1 or 2, even when the field is
                     ' invalid.
-                    strData = strREC(1).ToString
+                    strData = strREC(1)
                     If strData <> "0" AndAlso _
                        strData <> "1" AndAlso _
                        strData <> "2" Then
@@ -689,7 +689,7 @@ Public Class frmMakeExcelTool1
                     End If
                     '
                     strItemName = g_tblDstTypeJ(lngType) & "ファイル名"
-                    strData = strREC(2).ToString
+                    strData = strREC(2)
                     If strData.Length = 0 Then
                         GP_AppendMessage(strErrMsg, strMsg & strItemName & "がブランク")
                     Else
@@ -722,7 +722,7 @@ Public Class frmMakeExcelTool1
                         End Try
                     End If
                     '
-                    strData = strREC(4).ToString
+                    strData = strREC(4)
                     ' Field 4 is optional. It is checked only when it is not empty.
                     If strData.Length Then
                         strItemName = "初期化マクロブックファイル名"

@@ -90,7 +90,7 @@ Module modMakeExcelTool1
             For intIx As Integer = 0 To tblMakeExcelData.GetUpperBound(0)
                 strCommitMSG += "-----------------------------------------------------" + vbCrLf
                 ' Past the twentieth circled digit the number is shown in parentheses, as "(21)".
-                strCommitMSG += If(intIx < strCircleNo.Length, CStr(strCircleNo(intIx)), "(" & CStr(intIx + 1) & ")") + Space(1)
+                strCommitMSG += If(intIx < strCircleNo.Length, strCircleNo(intIx), "(" & (intIx + 1) & ")") + Space(1)
                 strCommitMSG += FP_EditMessageSUB(tblMakeExcelData(intIx))
             Next
             strCommitMSG += "-----------------------------------------------------"
@@ -205,7 +205,7 @@ Module modMakeExcelTool1
         Try
             ' The third argument of Workbooks.Open is ReadOnly, so the macro book is opened
             ' read-only.
-            objTempBook = objBooks.Open(strSrcFullname, , CType(True, Object))
+            objTempBook = objBooks.Open(strSrcFullname, , True)
         Catch Ex As Exception
             strMSG += Ex.Message
             MessageBox2.DialogShow(objOwner, strMSG, g_cnsProgTitle,
@@ -314,7 +314,7 @@ Module modMakeExcelTool1
                 tblItemNo(intIx) = intIx
             Next
         End If
-        Return CType(tblItemNo.Clone, Integer())
+        Return tblItemNo
 
     End Function
 
