@@ -43,8 +43,8 @@ Public Class clsMessageBox2REx
             '
             ' ダイアログ option Dialog を生成する
             '
-            Using g_objDlg As New dlgMessageBox2R
-                With g_objDlg
+            Using objDlg As New dlgMessageBox2R
+                With objDlg
                     '
                     ' ダイアログにコンテンツを設定する
                     '
@@ -72,7 +72,7 @@ Public Class clsMessageBox2REx
                     '
                     Return .prpReturnValue
                 End With
-            End Using ' g_objDlg
+            End Using ' objDlg
         Catch ex As Exception
             '
             ' 例外が発生した場合には
@@ -100,8 +100,8 @@ Public Class clsMessageBox2REx
             '
             ' ダイアログ option Dialog を生成する
             '
-            Using g_objDlg As New dlgMessageBox2R
-                With g_objDlg
+            Using objDlg As New dlgMessageBox2R
+                With objDlg
                     '
                     ' ダイアログにコンテンツを設定する
                     '
@@ -129,7 +129,7 @@ Public Class clsMessageBox2REx
                     '
                     Return .prpReturnValue
                 End With
-            End Using  ' g_objDlg 
+            End Using  ' objDlg 
         Catch ex As Exception
             '
             ' 例外が発生した場合には
@@ -170,10 +170,10 @@ Public Class clsMessageBox2REx
             '
             ' オプショナルダイアログを生成する
             '
-            Using g_objDlg As New dlgMessageBox2REx
+            Using objDlg As New dlgMessageBox2REx
                 ' The extended dialog takes the button captions and the extra message along with
                 ' the standard content in a single call.
-                With g_objDlg
+                With objDlg
                     '
                     ' ダイアログにコンテンツを設定する
                     '
@@ -206,7 +206,7 @@ Public Class clsMessageBox2REx
                     '
                     Return .prpReturnValue
                 End With
-            End Using  ' g_objDlg
+            End Using  ' objDlg
         Catch ex As Exception
             '
             ' 例外時には MsgBox をエミュレートする
@@ -252,8 +252,8 @@ Public Class clsMessageBox2REx
             '
             ' ダイアログ option Dialog を生成する
             '
-            Using g_objDlg As New dlgMessageBox2R
-                With g_objDlg
+            Using objDlg As New dlgMessageBox2R
+                With objDlg
                     '
                     ' ダイアログにコンテンツを設定する
                     '
@@ -282,7 +282,7 @@ Public Class clsMessageBox2REx
                     '
                     Return .prpReturnValue
                 End With
-            End Using ' g_objDlg
+            End Using ' objDlg
         Catch ex As Exception
             '
             ' 例外が発生した場合には

@@ -558,8 +558,8 @@ Friend Class dlgDataEntryForm
                     Dim fi As New System.IO.FileInfo(.FileName)
 
                     ' A file chosen from the initialising macro folder is stored by name only,
-                    ' which keeps the rule used at 997. The comparison is exact and uses the UNC
-                    ' form of the folder.
+                    ' as Form_DragDrop stores it. The comparison is exact and uses the UNC form of
+                    ' the folder.
                     If fi.DirectoryName = FP_ChangeNWDriveToUNCPath(modMakeExcelTool1.g_strInitMacroPathname) Then
                         ' フォルダが初期化マクロブック用のフォルダ
 
@@ -616,18 +616,18 @@ Friend Class dlgDataEntryForm
                     ' The new table is one row shorter. Example: upper bound 3 (four rows) gives
                     ' upper bound 2. With only one row it becomes an empty array.
                     Dim tblMakeExcelData(-1 + modMakeExcelTool1.g_tblMakeExcelData.GetUpperBound(0)) As modMakeExcelTool1.g_typMakeExcelData
-                    Dim intLoopMen As Int32 = 0
+                    Dim intIx As Int32 = 0
                     Dim intDstIx As Int32 = -1
 
                     ' # データテーブルの作成
                     '   (データの削除処理)
-                    Do Until intLoopMen > modMakeExcelTool1.g_tblMakeExcelData.GetUpperBound(0)
+                    Do Until intIx > modMakeExcelTool1.g_tblMakeExcelData.GetUpperBound(0)
                         ' Every row except g_tblIx is copied, in order.
-                        If intLoopMen <> g_tblIx Then
+                        If intIx <> g_tblIx Then
                             intDstIx += 1
-                            tblMakeExcelData(intDstIx) = modMakeExcelTool1.g_tblMakeExcelData(intLoopMen)
+                            tblMakeExcelData(intDstIx) = modMakeExcelTool1.g_tblMakeExcelData(intIx)
                         End If
-                        intLoopMen += 1
+                        intIx += 1
                     Loop
 
                     ' Rows after g_tblIx move down by one, so any index held for them elsewhere no
@@ -803,7 +803,7 @@ Friend Class dlgDataEntryForm
         Dim strSrcFilename As String
         Dim strDstFilename As String
         Dim strDstExtension As String
-        Dim intLoopMen As Int32
+        Dim intIx As Int32
 
         ' # 処理タイプのエラーチェック
         '   処理タイプが選択されているか
@@ -900,10 +900,10 @@ Friend Class dlgDataEntryForm
         End If
 
         ' # 既存の登録データとの整合性チェック
-        For intLoopMen = 0 To modMakeExcelTool1.g_tblMakeExcelData.GetUpperBound(0)
+        For intIx = 0 To modMakeExcelTool1.g_tblMakeExcelData.GetUpperBound(0)
             ' すべてのパラメータデータ
 
-            With modMakeExcelTool1.g_tblMakeExcelData(intLoopMen)
+            With modMakeExcelTool1.g_tblMakeExcelData(intIx)
 
                 ' This comparison is exact and case-sensitive. It runs over every stored row,
                 ' including the row being edited, and adds one message per match.
@@ -917,7 +917,7 @@ Friend Class dlgDataEntryForm
 
             End With
 
-        Next intLoopMen
+        Next intIx
 
         If strMsgBuff.Length <> 0 Then
             ' エラー発生
@@ -1266,16 +1266,16 @@ Friend Class dlgDataEntryForm
             '---------------------------------------------------------------------------------------------
             ' 変数宣言
             '---------------------------------------------------------------------------------------------
-            Dim strTmpleteExt As String
+            Dim strSrcExt As String
             ' Fills in the target name only for a new entry, so a stored name is never
             ' overwritten.
             Dim strDefName As String
-            Dim intCutIxa As Int32
+            Dim intCutIx As Int32
 
             '--------------------------------------------------------------------------------------------------------
             ' 作成元ファイルの拡張子
             '--------------------------------------------------------------------------------------------------------
-            strTmpleteExt = IO.Path.GetExtension(g_strBookFullname).ToLower
+            strSrcExt = IO.Path.GetExtension(g_strBookFullname).ToLower
 
             '--------------------------------------------------------------------------------------------------------
             ' デフォルトのファイル名  "拡張子無し"  (与えられているファイル名から拡張子を削除)
@@ -1284,10 +1284,10 @@ Friend Class dlgDataEntryForm
 
             ' ( 以前を使用
             If strDefName.Contains("(") Then
-                intCutIxa = strDefName.IndexOf("(")
+                intCutIx = strDefName.IndexOf("(")
                 ' Text from the first "(" onward is dropped. Example: "Sales(v2).xlsm" gives
                 ' "Sales". A name that starts with "(" leaves only the extension.
-                strDefName = strDefName.Substring(0, intCutIxa)
+                strDefName = strDefName.Substring(0, intCutIx)
             End If
 
             '--------------------------------------------------------------------------------------------------------
@@ -1296,7 +1296,7 @@ Friend Class dlgDataEntryForm
             '--------------------------------------------------------------------------------------------------------
             If OPT_ADDIN.Checked Then
                 ' For an add-in, a .xlsm or .xlsb source gives .xlam; any other source gives .xla.
-                If strTmpleteExt = ".xlsm" OrElse strTmpleteExt = ".xlsb" Then
+                If strSrcExt = ".xlsm" OrElse strSrcExt = ".xlsb" Then
                     TXT_DST_FILENAME.Text = strDefName & ".xlam"
                 Else
                     TXT_DST_FILENAME.Text = strDefName & ".xla"
@@ -1309,7 +1309,7 @@ Friend Class dlgDataEntryForm
             ElseIf OPT_WORKBOOK.Checked Then
                 ' For a workbook the source extension is kept. Without a "(" cut, the result
                 ' equals the source name, which FP_CheckForm refuses for workbooks.
-                TXT_DST_FILENAME.Text = strDefName & strTmpleteExt
+                TXT_DST_FILENAME.Text = strDefName & strSrcExt
 
                 '--------------------------------------------------------------------------------------------------------
                 ' タイプ別デフォルト作成先ファイル名を与える
@@ -1318,9 +1318,9 @@ Friend Class dlgDataEntryForm
             Else
                 ' For a template, .xlsx gives .xltx, .xlsm or .xlsb give .xltm, and anything else
                 ' gives .xlt.
-                If strTmpleteExt = ".xlsx" Then
+                If strSrcExt = ".xlsx" Then
                     TXT_DST_FILENAME.Text = strDefName & ".xltx"
-                ElseIf strTmpleteExt = ".xlsm" OrElse strTmpleteExt = ".xlsb" Then
+                ElseIf strSrcExt = ".xlsm" OrElse strSrcExt = ".xlsb" Then
                     TXT_DST_FILENAME.Text = strDefName & ".xltm"
                 Else
                     TXT_DST_FILENAME.Text = strDefName & ".xlt"
@@ -1372,7 +1372,7 @@ Friend Class dlgDataEntryForm
         Dim strOriginalDrive() As String    ' ネットワークドライブ情報格納用(ドライブ名とUNCパスの組)
         Dim intNetwork As Int32
         Dim NetWork As IWshRuntimeLibrary.IWshNetwork_Class
-        Dim objPathnameAsUNC As String
+        Dim strPathnameAsUNC As String
 
         ' Only paths whose second character is a colon are looked up. UNC paths, bare names and an
         ' empty string are returned unchanged.
@@ -1383,10 +1383,10 @@ Friend Class dlgDataEntryForm
             intNetwork = -1
             ReDim strOriginalDrive(intNetwork)
             NetWork = New IWshRuntimeLibrary.IWshNetwork_Class
-            For Each objBuff As String In NetWork.EnumNetworkDrives
+            For Each strBuff As String In NetWork.EnumNetworkDrives
                 intNetwork += 1
                 ReDim Preserve strOriginalDrive(intNetwork)
-                strOriginalDrive(intNetwork) = objBuff
+                strOriginalDrive(intNetwork) = strBuff
             Next
             ' The WSH object is released as soon as the list has been copied, before the matching
             ' loop runs.
@@ -1401,7 +1401,7 @@ Friend Class dlgDataEntryForm
 
             End If
 
-            objPathnameAsUNC = strPathname
+            strPathnameAsUNC = strPathname
 
             intNetwork = 0
             ' EnumNetworkDrives returns a flat list of pairs: an even position holds a local drive
@@ -1413,7 +1413,7 @@ Friend Class dlgDataEntryForm
                 If strPathname.StartsWith(strOriginalDrive(intNetwork)) Then
                     ' 該当するネットワークが見つかった
 
-                    objPathnameAsUNC = IO.Path.Combine(strOriginalDrive(intNetwork + 1), strPathname.Substring(3))
+                    strPathnameAsUNC = IO.Path.Combine(strOriginalDrive(intNetwork + 1), strPathname.Substring(3))
 
                     Exit Do
 
@@ -1422,7 +1422,7 @@ Friend Class dlgDataEntryForm
                 intNetwork += 2
             Loop
 
-            Return objPathnameAsUNC
+            Return strPathnameAsUNC
 
         Else
 
@@ -1533,7 +1533,7 @@ Friend Class dlgDataEntryForm
         '----------------------------------------------------------------------------------------------------
         ' 半角文字がコントロール幅に何文字表示できるかを返却
         '----------------------------------------------------------------------------------------------------
-        Dim strTwo As String = New String("a"c, 5000)
+        Dim strMeasure As String = New String("a"c, 5000)
         Dim i As Int32 = 0
 
         ' This overwrites and then clears the box's Text, so it must run before anything is put in
@@ -1545,7 +1545,7 @@ Friend Class dlgDataEntryForm
             Dim intWidth As Int32 = .Width
 
             ' 計測用の文字列を設定
-            .Text = strTwo
+            .Text = strMeasure
 
             ' コントロール幅の最大文字幅インデックスを求める
             Do While i <= .TextLength

@@ -153,11 +153,11 @@ Friend Class dlgShowExcelForm
         Dim intGrid As Integer
         Dim intDataCnt As Integer
         Dim intRow As Integer
-        Dim intStartColInfo As Integer
-        Dim intStartRowInfo As Integer
+        Dim intLastRow As Integer
+        Dim intLastColumn As Integer
 
         Dim objXls_Application As Object = Nothing
-        Dim objXls_WorkBooks As Object = Nothing
+        Dim objXls_WorkBook As Object = Nothing
         Dim strReadFileName As String
         Dim intItemNoList As Integer()
         Dim objDataSet As Object(,)
@@ -193,7 +193,7 @@ Friend Class dlgShowExcelForm
 
         '「新しいテンプレートファイルから開く」
         If clsExcel.GetWorkbook(strReadFileName, objXls_Application, _
-                                objXls_WorkBooks, 0, True, g_blnNewInstance, True, True) = False Then
+                                objXls_WorkBook, 0, True, g_blnNewInstance, True, True) = False Then
             Exit Sub
         End If
 
@@ -258,27 +258,26 @@ Friend Class dlgShowExcelForm
         LBL_SYORITYU.Refresh()
 
         'シート確定
-        If clsExcel.GetWorksheet(objXls_WorkBooks, objXls_WorkSheets, objXls_WorkSheet, _
+        If clsExcel.GetWorksheet(objXls_WorkBook, objXls_WorkSheets, objXls_WorkSheet, _
                                     String.Empty, 1, True) = False Then
             ' Excel and the workbook are released before leaving; the return value stays 0.
-            clsExcel.SuspendExcelProc(objXls_Application, objXls_WorkBooks, False, False)
+            clsExcel.SuspendExcelProc(objXls_Application, objXls_WorkBook, False, False)
             Exit Sub
         End If
 
         ' The last row is intMax + 3 because data starts on row 3 and intMax is the last array
         ' index.
-        intStartColInfo = intMax + 3
-        intStartRowInfo = 9
+        intLastRow = intMax + 3
+        intLastColumn = 9
 
         Try
             '------------◆
             With objXls_WorkSheet
 
                 ' The array (intMax + 1 rows by 9 columns) lands on rows 3 to intMax + 3 and
-                ' columns 1 to 9. Here intStartColInfo holds the last row and intStartRowInfo the
-                ' last column; e.g. 5 items give intMax 4, so cells A3:I7. An empty list (intMax
+                ' columns 1 to 9; e.g. 5 items give intMax 4, so cells A3:I7. An empty list (intMax
                 ' -1) writes no row, since rows 3 to 2 would reach the header row.
-                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intStartColInfo, intStartRowInfo)).Value = objDataSet
+                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intLastRow, intLastColumn)).Value = objDataSet
 
                 '日付の表示形式
                 .Cells(1, 9).EntireColumn.NumberFormatLocal = "yyyy/MM/dd hh:mm"
@@ -289,12 +288,12 @@ Friend Class dlgShowExcelForm
                     ' Page setup failures are swallowed so the written data still counts as
                     ' success.
                     .PageSetup.RightHeader = Today.ToString("yyyy/MM/dd")
-                    .PageSetup.PrintArea = .Range(.Cells(3, 1), .Cells(intStartColInfo, intStartRowInfo)).Address
+                    .PageSetup.PrintArea = .Range(.Cells(3, 1), .Cells(intLastRow, intLastColumn)).Address
                 Catch ex As Exception
                 End Try
 
                 ' Sets the height for every data row, 3 through intMax + 3 (none for an empty list).
-                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intStartColInfo, 1)).EntireRow.RowHeight = 11.25
+                If intMax >= 0 Then .Range(.Cells(3, 1), .Cells(intLastRow, 1)).EntireRow.RowHeight = 11.25
             End With
             '------------◆
 
@@ -312,7 +311,7 @@ Friend Class dlgShowExcelForm
             ' Finally also runs after Exit Sub in the Catch, so the sheet and Excel are released
             ' on both success and failure.
             clsExcel.ReleaseComObject(objXls_WorkSheet)                            'Objectを解放
-            clsExcel.SuspendExcelProc(objXls_Application, objXls_WorkBooks, True, False)
+            clsExcel.SuspendExcelProc(objXls_Application, objXls_WorkBook, True, False)
         End Try
 
     End Sub
