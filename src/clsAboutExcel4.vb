@@ -24,7 +24,7 @@ Partial Friend Class clsAboutExcel4 : Implements IDisposable
     Private g_swNewInstance As Boolean = False
     Private g_swPrintCancel As Boolean = False
     Private g_swExcelDuringProc As Boolean = False
-    Private g_blnUseKeyDown As Boolean = False  '20210123
+    Private g_blnUseKeyDown As Boolean = False
     Private g_swExcelEnableEvents As Boolean = True
     Private g_strFatalErrMSG As String = ""
 
@@ -36,7 +36,7 @@ Partial Friend Class clsAboutExcel4 : Implements IDisposable
     Friend Sub New(ByRef objOwner As Object,
                    Optional ByVal blnUseKeyDown As Boolean = False)
         g_objOwnerForm = objOwner
-        g_blnUseKeyDown = blnUseKeyDown '20210123
+        g_blnUseKeyDown = blnUseKeyDown
         g_swNewInstance = False
         g_swExcelEnableEvents = True
         g_swPrintCancel = False

@@ -7,12 +7,12 @@ Friend Class dlgDataListForm
     ''' This matches the highest cell index written in GP_EditDGVRow; the grid has seven columns, 0
     ''' to 6.
     ''' </summary>
-    Const g_cnsDGVColumnMAX As Integer = 6   '★DGV_ICHIRAN新版・No.12
+    Const g_cnsDGVColumnMAX As Integer = 6
 
     Dim g_objOmitDoubleClick As clsOmitDoubleClick2
     Dim g_blnEnabledODC As Boolean = False
 
-    Dim g_tblDefaultColumnWidth() As Integer    'デフォルトで定義された列幅配列★TBL_COL_IDX新版・No.2
+    Dim g_tblDefaultColumnWidth() As Integer    'デフォルトで定義された列幅配列
 
     Dim g_blnUseSearch As Boolean = False       '検索を使用するか？
     Dim g_intSearchColInfo As Integer = -1      '検索対象の列情報
@@ -28,7 +28,6 @@ Friend Class dlgDataListForm
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
-        '★DGV_ICHIRAN新版・No.9-->
         If Not Me.DesignMode Then
             g_objOmitDoubleClick = New clsOmitDoubleClick2(Me, True, g_blnEnabledODC)
             Dim typDGVColInfo() As g_typDGVColInfo = Nothing
@@ -40,11 +39,11 @@ Friend Class dlgDataListForm
             GP_SetColumnInfo(typDGVColInfo, "作成先ファイル", 150, DataGridViewContentAlignment.MiddleLeft, DataGridViewColumnSortMode.Automatic, "", True)
             GP_SetColumnInfo(typDGVColInfo, "PW", 30, DataGridViewContentAlignment.MiddleCenter, DataGridViewColumnSortMode.Automatic, "", True)
             GP_SetColumnInfo(typDGVColInfo, "初期化マクロブック", 200, DataGridViewContentAlignment.MiddleLeft, DataGridViewColumnSortMode.Automatic, "", True)
-            GP_SetColumnInfo(typDGVColInfo, "更新日時", 145, DataGridViewContentAlignment.MiddleLeft, DataGridViewColumnSortMode.Automatic, "", True)        'No.15追加
+            GP_SetColumnInfo(typDGVColInfo, "更新日時", 145, DataGridViewContentAlignment.MiddleLeft, DataGridViewColumnSortMode.Automatic, "", True)
 
             ' This is taken before the saved widths are passed in below, so the column reset
             ' returns to the widths set above (30, 150, 80 and so on).
-            g_tblDefaultColumnWidth = FP_GetDefaultColumnWidth(typDGVColInfo)               '★TBL_COL_IDX新版・No.2
+            g_tblDefaultColumnWidth = FP_GetDefaultColumnWidth(typDGVColInfo)
 
             Call GP_AdjustColumnWidth(typDGVColInfo, My.Settings.DataList_Width)
 
@@ -52,16 +51,15 @@ Friend Class dlgDataListForm
 
             ' The index column stays in the grid because GP_ShowEntryForm and the delete
             ' renumbering read it, but it is never shown.
-            DGV_ICHIRAN.Columns(0).Visible = False              '★DGV_ICHIRAN新版・No.12
+            DGV_ICHIRAN.Columns(0).Visible = False
 
-            Call GP_AdjustDGVColumnDisplayIndex(DGV_ICHIRAN, My.Settings.DataList_DisplayIndex)     'No.15追加
+            Call GP_AdjustDGVColumnDisplayIndex(DGV_ICHIRAN, My.Settings.DataList_DisplayIndex)
 
-            GP_AdjustFormSizeByDpi(Me)                          'No.15追加
+            GP_AdjustFormSizeByDpi(Me)
 
-            AddHandler DGV_ICHIRAN.ColumnHeaderMouseClick,      '▼贅肉
+            AddHandler DGV_ICHIRAN.ColumnHeaderMouseClick,
                                     AddressOf DGV_ColumnHeaderMouseClick
         End If
-        '<--★DGV_ICHIRAN新版・No.9
     End Sub
     '---------------------------------------------------------------------------
     '	機能	：	フォームが閉じる時
@@ -70,16 +68,16 @@ Friend Class dlgDataListForm
         With My.Settings
             ' Widths and display order are read from the grid itself, so resizing or dragging
             ' columns is kept for the next session.
-            .DataList_Width = FP_GetDGVColumnWidth(DGV_ICHIRAN)         '★DGV_ICHIRAN新版・No.9
-            .DataList_DisplayIndex = FP_GetDGVColumnDisplayIndex(DGV_ICHIRAN)   'No.15追加
+            .DataList_Width = FP_GetDGVColumnWidth(DGV_ICHIRAN)
+            .DataList_DisplayIndex = FP_GetDGVColumnDisplayIndex(DGV_ICHIRAN)
 
             ' When the form is maximized or minimized, its bounds are not saved and the last
             ' normal bounds are kept. WindowState is still saved.
-            If Me.WindowState = FormWindowState.Normal Then       'No.15追加（前回、アイコン化した場合は残さない。）
+            If Me.WindowState = FormWindowState.Normal Then       '前回、アイコン化した場合は残さない。
                 .DataList_FormSize = Me.Size
                 .DataList_FormLocation = Me.Location
             End If
-            .DataList_WindowState = Me.WindowState      'No.15追加
+            .DataList_WindowState = Me.WindowState
         End With
     End Sub
     '---------------------------------------------------------------------------
@@ -97,7 +95,7 @@ Friend Class dlgDataListForm
         ' state returns to those bounds. A minimized state is not restored: the modal list would
         ' open as an icon.
         If My.Settings.DataList_WindowState <> FormWindowState.Minimized Then
-            Me.WindowState = CType(My.Settings.DataList_WindowState, FormWindowState)   'No.15追加
+            Me.WindowState = CType(My.Settings.DataList_WindowState, FormWindowState)
         End If
     End Sub
     '---------------------------------------------------------------------------
@@ -111,11 +109,9 @@ Friend Class dlgDataListForm
         g_intSearchMode = -1            '指定なし
         g_strSearchNaiyou = String.Empty  '指定なし
         MNU_KAIJO.Visible = False      '検索解除機能無効
-        'No.15追加<--
         If Me.StartPosition <> FormStartPosition.Manual Then
             Me.StartPosition = FormStartPosition.Manual
         End If
-        'No.15追加-->
         GP_ShowForm()
         g_objOmitDoubleClick.Shown = True
     End Sub
@@ -183,7 +179,7 @@ Friend Class dlgDataListForm
     End Sub
 
     Private Sub DGV_ICHIRAN_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles DGV_ICHIRAN.Leave
-        DGV_ICHIRAN.CurrentCell = Nothing       '▼贅肉
+        DGV_ICHIRAN.CurrentCell = Nothing
     End Sub
 
     '---------------------------------------------------------------------------
@@ -194,7 +190,7 @@ Friend Class dlgDataListForm
             If g_objOmitDoubleClick.CheckDoubleClick(False) Then
                 Exit Sub                            'ボタンのダブルクリックと予想される場合は無視する
             End If
-            Call GP_ResetDGVColumnChange(Me, DGV_ICHIRAN, g_tblDefaultColumnWidth, prpFormProgTitle, False)     '★TBL_COL_IDX新版・No.2
+            Call GP_ResetDGVColumnChange(Me, DGV_ICHIRAN, g_tblDefaultColumnWidth, prpFormProgTitle, False)
         End If
     End Sub
 
@@ -245,7 +241,6 @@ Friend Class dlgDataListForm
     End Sub
     '----------------------------------------------------------------------------
     '	機能	：	Excel出力メニューが押された時
-    'No.6	2016/01/18	キャンセル追加
     '----------------------------------------------------------------------------
     Private Sub MNU_EXCEL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MNU_EXCEL.Click
         If g_blnEnabledODC Then
@@ -292,8 +287,6 @@ Friend Class dlgDataListForm
     '	機能	：	表示する
     '	引数	：	なし
     '	戻値	：	なし
-    'No.2016/05/15	DGV_ICHIRAN修正・No.12 「全て表示」の件
-    'No.2016/06/22  DGV_ICHIRAN新版
     '---------------------------------------------------------------------------
     Private Sub GP_ShowForm()
         '-------------------------------------------------------------------
@@ -309,10 +302,10 @@ Friend Class dlgDataListForm
                                                       )
         ' The clear-search menu is shown only while a search filter is active.
         MNU_KAIJO.Visible = g_blnUseSearch
-        Dim intDataCount As Integer = 0         'No.12修正
+        Dim intDataCount As Integer = 0
         With DGV_ICHIRAN
             ' An empty array has upper bound -1, so no rows are added and the count shows (0件).
-            For intNewRow As Integer = 0 To tblItemNo.GetUpperBound(0)             'No.12修正
+            For intNewRow As Integer = 0 To tblItemNo.GetUpperBound(0)
                 intDataCount += 1                'データ件数（0件～）
                 ' The new row is at index intNewRow only because the grid was emptied at the start
                 ' of GP_ShowForm.
@@ -321,7 +314,7 @@ Friend Class dlgDataListForm
             Next
         End With
 
-        STS_KENSU.Text = "(" & intDataCount.ToString() & "件)"  'No.12修正
+        STS_KENSU.Text = "(" & intDataCount.ToString() & "件)"
         ' The Excel output and bulk reference change menus appear only when the list has rows.
         ' Form_Load keeps them hidden until the first load.
         MNU_EXCEL.Visible = (intDataCount <> 0)
@@ -342,7 +335,7 @@ Friend Class dlgDataListForm
         With dgvRow.Cells
             ' The order of Item(0) to Item(6) must match the order of the GP_SetColumnInfo calls
             ' in the constructor.
-            .Item(0).Value = IX    'No.12修正
+            .Item(0).Value = IX
 
             .Item(1).Value = typMakeExcelData.SrcFilename   '作成元ファイル名
             .Item(2).Value = g_tblDstType(typMakeExcelData.DstType)         'タイプ
