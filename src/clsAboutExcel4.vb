@@ -98,9 +98,6 @@ Partial Friend Class clsAboutExcel4 : Implements IDisposable
                                 Optional ByVal blnDispFatalError As Boolean = True,
                                 Optional ByVal blnEnableEvents As Boolean = True) _
                                 As Boolean
-        Const cnsPrgID As String = "clsAboutExcel.vb"
-        Const cnsFncID As String = "GetWorkbook"
-        Dim strExcelFullPath As String = String.Empty
         Dim objWorkbooks As Object = Nothing
 
         ' Outputs and the error text are cleared first, so a workbook or message from an earlier

@@ -579,7 +579,6 @@ Public Class frmMakeExcelTool1
     Private Sub GP_ImportParameters()
         Dim strMsg As String
         Dim strFilename As String
-        Dim CH_FilenameInvalid() As Char = Path.GetInvalidFileNameChars()
         Dim strErrMsg As String
         '
         strMsg = "登録内容のインポートを行ないます。" & vbNewLine
